@@ -82,8 +82,8 @@ Public Class FrmMain
                 End If
 
                 If SQLEXECUTE(Strline) = False Then
-                    ' i is zero-based, so the first line of sendsql.txt is reported as 0.
-                    MsgBox(i.ToString & "번째줄 쿼리오류!!!")
+                    ' i is zero-based: the line of sendsql.txt is i + 1.
+                    MsgBox((i + 1).ToString & "번째줄 쿼리오류!!!")
                     Exit Try
                 End If
 
@@ -98,7 +98,7 @@ Public Class FrmMain
         Catch ex As Exception
             Timer1.Enabled = False
             Timer2.Enabled = False
-            MsgBox(i.ToString & "번째줄 쿼리에 문제가 있습니다." & vbCrLf & vbCrLf & ex.Message)
+            MsgBox((i + 1).ToString & "번째줄 쿼리에 문제가 있습니다." & vbCrLf & vbCrLf & ex.Message)
         End Try
     End Function
 
