@@ -60,8 +60,9 @@ Public Class FrmMainTests
 
         Assert.Equal({DONE_MESSAGE}, messages)
         Assert.Equal({"A001 사과 10", "A002 Pear 5"}, Rows("Program Files\MJPDAL\DBS\dbMain.sdf"))
-        Assert.Equal("old", File.ReadAllText(Assert.Single(Backups())))
-        Assert.Matches("dbMain_\d{12}\.sdf$", Backups()(0))
+        Dim backup = Assert.Single(Backups())
+        Assert.Equal("old", File.ReadAllText(backup))
+        Assert.Matches("dbMain_\d{12}\.sdf$", backup)
         Assert.True(progress.Count > 2)
         Assert.Equal(100, m_frm.ProgressBar1.Value)
         Assert.True(m_frm.PicArrow01.Visible And m_frm.PicArrow03.Visible And m_frm.PicArrow05.Visible)
@@ -87,7 +88,7 @@ Public Class FrmMainTests
 
         Assert.Equal({"2번째줄 쿼리오류!!!", "Insert Data 오류!!!"}, Transfer())
 
-        Assert.Equal("old", File.ReadAllText(Path.Combine(m_strPda, "Program Files/MJPDAL/DBS/dbMain.sdf")))
+        Assert.Equal("old", File.ReadAllText(OnPda("Program Files\MJPDAL\DBS\dbMain.sdf")))
         Assert.False(Directory.Exists(Path.Combine(m_strApp, "DBS/PDA DB 백업")))
     End Sub
 
@@ -103,8 +104,12 @@ Public Class FrmMainTests
         Assert.Empty(Backups())
     End Sub
 
+    Private Function OnPda(ByVal strFile As String) As String
+        Return Path.Combine(m_strPda, strFile.Replace("\"c, Path.DirectorySeparatorChar))
+    End Function
+
     Private Sub PutOnPda(ByVal strFile As String)
-        Dim strPath = Path.Combine(m_strPda, strFile.Replace("\"c, Path.DirectorySeparatorChar))
+        Dim strPath = OnPda(strFile)
         Directory.CreateDirectory(Path.GetDirectoryName(strPath))
         File.WriteAllText(strPath, "old")
     End Sub
@@ -115,7 +120,7 @@ Public Class FrmMainTests
 
     Private Function Rows(ByVal strFile As String) As List(Of String)
         Dim list As New List(Of String)
-        Using db As New SqliteConnection("Data Source=" & Path.Combine(m_strPda, strFile.Replace("\"c, Path.DirectorySeparatorChar)))
+        Using db As New SqliteConnection("Data Source=" & OnPda(strFile))
             db.Open()
             Using cmd As New SqliteCommand("SELECT CODE, NAME, QTY FROM ITEM ORDER BY CODE", db)
                 Using reader = cmd.ExecuteReader()
