@@ -260,6 +260,9 @@ Public Class FrmMain
     End Sub
 
     Private Sub BtnStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnStart.Click
+        ' A transfer that is still running keeps the database file and the connection to itself.
+        If thListen IsNot Nothing AndAlso thListen.IsAlive Then Exit Sub
+
         Try
             Timer1.Enabled = True
             Timer2.Enabled = True

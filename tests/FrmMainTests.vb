@@ -93,6 +93,17 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
+    Public Sub Transfer_IgnoresStartWhileItRuns()
+        PutOnPda("Program Files\MJPDAL\MJPDAL.exe")
+        PutOnPda("Program Files\MJPDAL\DBS\dbMain.sdf")
+        m_frm.BtnStart.PerformClick()
+
+        Assert.Equal({DONE_MESSAGE}, Transfer())
+
+        Assert.Equal({"A001 사과 10", "A002 Pear 5"}, Rows("Program Files\MJPDAL\DBS\dbMain.sdf"))
+    End Sub
+
+    <Fact>
     Public Sub Transfer_WithNoPdaReportsTheConnectionAndCopiesNothing()
         Environment.SetEnvironmentVariable("PDA_ROOT", Nothing)
 
