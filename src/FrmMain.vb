@@ -68,6 +68,7 @@ Public Class FrmMain
                 List.Add(g_reader.ReadLine)
 
             Loop
+            g_reader.Close()
 
 
             Dim g_CommandList(List.Count - 1) As String
@@ -75,8 +76,8 @@ Public Class FrmMain
             For i = 0 To List.Count - 1
                 Dim Strline As String = List.Item(i).ToString
 
-                ' Execution stops at the first empty line, and any statements after it are
-                ' ignored.
+                ' Each statement is followed by a line that is skipped, so an empty line in a
+                ' statement's place ends the run, and any statements after it are ignored.
                 If Strline = "" Then
                     Exit For
                 End If
@@ -88,10 +89,8 @@ Public Class FrmMain
                 End If
 
                 '아래한줄 띄워줌
-                g_reader.ReadLine()
+                i = i + 1
             Next
-
-            g_reader.Close()
 
             Createsdf = True
 

@@ -19,7 +19,9 @@ Public Class FrmMainTests
         Directory.CreateDirectory(Path.Combine(m_strApp, "DBS"))
         File.WriteAllLines(Path.Combine(m_strApp, "sendsql.txt"), {
             "INSERT INTO ITEM (CODE, NAME, QTY) VALUES ('A001', '사과', 10)",
+            "",
             "INSERT INTO ITEM (CODE, NAME, QTY) VALUES ('A002', 'Pear', 5)",
+            "",
             "",
             "INSERT INTO ITEM (CODE, NAME, QTY) VALUES ('A003', 'Grape', 1)"})
         APP_Path = m_strApp
@@ -82,11 +84,12 @@ Public Class FrmMainTests
     Public Sub Transfer_StopsAtABadLineAndCopiesNothing()
         File.WriteAllLines(Path.Combine(m_strApp, "sendsql.txt"), {
             "INSERT INTO ITEM (CODE, NAME, QTY) VALUES ('A001', '사과', 10)",
+            "",
             "INSERT INTO ITEM (CODE, NAME) VALUES ('A002')"})
         PutOnPda("Program Files\MJPDAL\MJPDAL.exe")
         PutOnPda("Program Files\MJPDAL\DBS\dbMain.sdf")
 
-        Assert.Equal({"2번째줄 쿼리오류!!!", "Insert Data 오류!!!"}, Transfer())
+        Assert.Equal({"3번째줄 쿼리오류!!!", "Insert Data 오류!!!"}, Transfer())
 
         Assert.Equal("old", File.ReadAllText(OnPda("Program Files\MJPDAL\DBS\dbMain.sdf")))
         Assert.False(Directory.Exists(Path.Combine(m_strApp, "DBS/PDA DB 백업")))
