@@ -30,6 +30,8 @@ Public Class FrmMain
             End If
 
             If CreateDB() = False Then
+                OnUIThread(Sub() Timer1.Enabled = False)
+                OnUIThread(Sub() Timer2.Enabled = False)
                 MsgBox("CreateDB 오류!!")
                 Exit Try
             End If
@@ -38,6 +40,8 @@ Public Class FrmMain
             conn.Open()
 
             If CreateTable() = False Then
+                OnUIThread(Sub() Timer1.Enabled = False)
+                OnUIThread(Sub() Timer2.Enabled = False)
                 MsgBox("CreateTable 오류!!")
                 Exit Try
             End If
@@ -46,8 +50,8 @@ Public Class FrmMain
 
         Catch ex As Exception
             conn.Close()
-            Timer1.Enabled = False
-            Timer2.Enabled = False
+            OnUIThread(Sub() Timer1.Enabled = False)
+            OnUIThread(Sub() Timer2.Enabled = False)
             MsgBox(ex.Message)
         End Try
 
@@ -83,6 +87,8 @@ Public Class FrmMain
                 End If
 
                 If SQLEXECUTE(Strline) = False Then
+                    OnUIThread(Sub() Timer1.Enabled = False)
+                    OnUIThread(Sub() Timer2.Enabled = False)
                     ' i is zero-based: the line of sendsql.txt is i + 1.
                     MsgBox((i + 1).ToString & "번째줄 쿼리오류!!!")
                     Exit Try
@@ -95,8 +101,8 @@ Public Class FrmMain
             Createsdf = True
 
         Catch ex As Exception
-            Timer1.Enabled = False
-            Timer2.Enabled = False
+            OnUIThread(Sub() Timer1.Enabled = False)
+            OnUIThread(Sub() Timer2.Enabled = False)
             MsgBox((i + 1).ToString & "번째줄 쿼리에 문제가 있습니다." & vbCrLf & vbCrLf & ex.Message)
         End Try
     End Function
@@ -202,8 +208,8 @@ Public Class FrmMain
             DBMovePCtoPDA = True
 
         Catch ex As System.Exception
-            Timer1.Enabled = False
-            Timer2.Enabled = False
+            OnUIThread(Sub() Timer1.Enabled = False)
+            OnUIThread(Sub() Timer2.Enabled = False)
             MessageBox.Show("PDA 장치와 연결되지 않았습니다. 연결을 확인해주십시요. (" & ex.Message & ")", "Copy file To PDA")
         Finally
             objRapi.Disconnect()
@@ -211,6 +217,16 @@ Public Class FrmMain
 
     End Function
 
+
+    ''' <summary>
+    ''' The controls and timers belong to the UI thread, and StartListen runs on thListen. Once the
+    ''' window is closed, its timers are disposed and there is nothing left to change.
+    ''' </summary>
+    Private Sub OnUIThread(ByVal change As MethodInvoker)
+        If Me.IsHandleCreated Then
+            Me.Invoke(change)
+        End If
+    End Sub
 
     Public Sub StartListen()
         Try
@@ -238,21 +254,23 @@ Public Class FrmMain
                 Exit Sub
             End If
 
-            ProgressBar1.Value = 100
-            Timer1.Enabled = False
-            Timer2.Enabled = False
+            OnUIThread(Sub()
+                           ProgressBar1.Value = 100
+                           Timer1.Enabled = False
+                           Timer2.Enabled = False
 
-            PicArrow01.Visible = True
-            PicArrow02.Visible = True
-            PicArrow03.Visible = True
-            PicArrow04.Visible = True
-            PicArrow05.Visible = True
+                           PicArrow01.Visible = True
+                           PicArrow02.Visible = True
+                           PicArrow03.Visible = True
+                           PicArrow04.Visible = True
+                           PicArrow05.Visible = True
+                       End Sub)
 
             MsgBox("PC -> PDA 로 모든데이터가 전송 완료되었습니다." & vbNewLine & vbNewLine & "PDA를 PC에서 제거 후 사용하기 바랍니다.")
 
         Catch ex As Exception
-            Timer1.Enabled = False
-            Timer2.Enabled = False
+            OnUIThread(Sub() Timer1.Enabled = False)
+            OnUIThread(Sub() Timer2.Enabled = False)
 
             MsgBox(ex.Message)
         End Try

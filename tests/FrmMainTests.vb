@@ -57,6 +57,11 @@ Public Class FrmMainTests
         PutOnPda("Program Files\MJPDAL\MJPDAL.exe")
         PutOnPda("Program Files\MJPDAL\DBS\dbMain.sdf")
         Dim progress As New HashSet(Of Integer)
+        Dim threads As New HashSet(Of Threading.Thread)
+        ' The bar and the arrows change on the window's thread alone; once the timers are off, Mono's
+        ' message box redraws the window that it disables from the transfer's thread.
+        AddHandler m_frm.ProgressBar1.Invalidated, Sub() If m_frm.Timer2.Enabled Then threads.Add(Threading.Thread.CurrentThread)
+        AddHandler m_frm.PicArrow05.VisibleChanged, Sub() threads.Add(Threading.Thread.CurrentThread)
 
         Dim messages = Transfer(Sub() progress.Add(m_frm.ProgressBar1.Value))
 
@@ -68,6 +73,7 @@ Public Class FrmMainTests
         Assert.True(progress.Count > 2)
         Assert.Equal(100, m_frm.ProgressBar1.Value)
         Assert.True(m_frm.PicArrow01.Visible And m_frm.PicArrow03.Visible And m_frm.PicArrow05.Visible)
+        Assert.Equal({Threading.Thread.CurrentThread}, threads)
     End Sub
 
     <Fact>
