@@ -30,8 +30,7 @@ Public Class FrmMain
             End If
 
             If CreateDB() = False Then
-                OnUIThread(Sub() Timer1.Enabled = False)
-                OnUIThread(Sub() Timer2.Enabled = False)
+                StopTimers()
                 MsgBox("CreateDB 오류!!")
                 Exit Try
             End If
@@ -40,8 +39,7 @@ Public Class FrmMain
             conn.Open()
 
             If CreateTable() = False Then
-                OnUIThread(Sub() Timer1.Enabled = False)
-                OnUIThread(Sub() Timer2.Enabled = False)
+                StopTimers()
                 MsgBox("CreateTable 오류!!")
                 Exit Try
             End If
@@ -50,8 +48,7 @@ Public Class FrmMain
 
         Catch ex As Exception
             conn.Close()
-            OnUIThread(Sub() Timer1.Enabled = False)
-            OnUIThread(Sub() Timer2.Enabled = False)
+            StopTimers()
             MsgBox(ex.Message)
         End Try
 
@@ -87,8 +84,7 @@ Public Class FrmMain
                 End If
 
                 If SQLEXECUTE(Strline) = False Then
-                    OnUIThread(Sub() Timer1.Enabled = False)
-                    OnUIThread(Sub() Timer2.Enabled = False)
+                    StopTimers()
                     ' i is zero-based: the line of sendsql.txt is i + 1.
                     MsgBox((i + 1).ToString & "번째줄 쿼리오류!!!")
                     Exit Try
@@ -101,8 +97,7 @@ Public Class FrmMain
             Createsdf = True
 
         Catch ex As Exception
-            OnUIThread(Sub() Timer1.Enabled = False)
-            OnUIThread(Sub() Timer2.Enabled = False)
+            StopTimers()
             MsgBox((i + 1).ToString & "번째줄 쿼리에 문제가 있습니다." & vbCrLf & vbCrLf & ex.Message)
         End Try
     End Function
@@ -208,8 +203,7 @@ Public Class FrmMain
             DBMovePCtoPDA = True
 
         Catch ex As System.Exception
-            OnUIThread(Sub() Timer1.Enabled = False)
-            OnUIThread(Sub() Timer2.Enabled = False)
+            StopTimers()
             MessageBox.Show("PDA 장치와 연결되지 않았습니다. 연결을 확인해주십시요. (" & ex.Message & ")", "Copy file To PDA")
         Finally
             objRapi.Disconnect()
@@ -226,6 +220,13 @@ Public Class FrmMain
         If Me.IsHandleCreated Then
             Me.Invoke(change)
         End If
+    End Sub
+
+    Private Sub StopTimers()
+        OnUIThread(Sub()
+                       Timer1.Enabled = False
+                       Timer2.Enabled = False
+                   End Sub)
     End Sub
 
     Public Sub StartListen()
@@ -269,8 +270,7 @@ Public Class FrmMain
             MsgBox("PC -> PDA 로 모든데이터가 전송 완료되었습니다." & vbNewLine & vbNewLine & "PDA를 PC에서 제거 후 사용하기 바랍니다.")
 
         Catch ex As Exception
-            OnUIThread(Sub() Timer1.Enabled = False)
-            OnUIThread(Sub() Timer2.Enabled = False)
+            StopTimers()
 
             MsgBox(ex.Message)
         End Try
