@@ -58,24 +58,22 @@ Public Class FrmMain
         Dim i As Long
 
         Try
-            Dim List As New List(Of String)
+            Dim Lines As New List(Of String)
             Createsdf = False
 
-            List.Clear()
+            Lines.Clear()
 
-            Dim g_reader As New StreamReader(APP_Path & "\sendsql.txt")
+            Dim reader As New StreamReader(APP_Path & "\sendsql.txt")
 
-            Do While g_reader.Peek >= 0
-                List.Add(g_reader.ReadLine)
+            Do While reader.Peek >= 0
+                Lines.Add(reader.ReadLine)
 
             Loop
-            g_reader.Close()
+            reader.Close()
 
 
-            Dim g_CommandList(List.Count - 1) As String
-
-            For i = 0 To List.Count - 1
-                Dim Strline As String = List.Item(i).ToString
+            For i = 0 To Lines.Count - 1
+                Dim Strline As String = Lines.Item(i)
 
                 ' Each statement is followed by a line that is skipped, so an empty line in a
                 ' statement's place ends the run, and any statements after it are ignored.
