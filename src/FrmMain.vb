@@ -102,9 +102,9 @@ Public Class FrmMain
 
 
     Private Sub progressMove()
-        ' Value moves in steps of 5 from 0 and lands exactly on 100 after 20 ticks (1 second at 50
-        ' ms) before wrapping. A start value that is not a multiple of 5 would step past Maximum.
-        If ProgressBar1.Value = 100 Then
+        ' Value moves in steps of 5 from 0 and lands exactly on Maximum before wrapping. A start
+        ' value or Maximum that is not a multiple of 5 would step past Maximum.
+        If ProgressBar1.Value = ProgressBar1.Maximum Then
             ProgressBar1.Value = 0
         Else
             ProgressBar1.Value = ProgressBar1.Value + 5
@@ -120,7 +120,7 @@ Public Class FrmMain
     Private Sub FrmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Text = "PC -> PDA 데이터 전송"
         m_iArrow = 0
-        ' This must stay 100 to match the wrap point in progressMove.
+        ' 20 steps of 5 in progressMove, 1 second at 50 ms.
         ProgressBar1.Maximum = 100
     End Sub
 
@@ -254,7 +254,7 @@ Public Class FrmMain
             End If
 
             OnUIThread(Sub()
-                           ProgressBar1.Value = 100
+                           ProgressBar1.Value = ProgressBar1.Maximum
                            Timer1.Enabled = False
                            Timer2.Enabled = False
 
