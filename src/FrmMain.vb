@@ -142,7 +142,7 @@ Public Class FrmMain
                 ' GetDeviceFileAttributes throws when the file is absent, so reaching the next
                 ' line means it exists. Any exception at all selects the Korean-named fallback
                 ' folder.
-                strExist = objRapi.GetDeviceFileAttributes("\Program Files\MJPDAL\DBS\dbMain.sdf")
+                objRapi.GetDeviceFileAttributes("\Program Files\MJPDAL\DBS\dbMain.sdf")
                 strExist = "EXIST"
             Catch ex As Exception
                 strExist = ex.Message
@@ -185,7 +185,7 @@ Public Class FrmMain
             Try
                 ' The presence of the program, not of the database, decides which folder receives
                 ' the file.
-                strExist = objRapi.GetDeviceFileAttributes("\Program Files\MJPDAL\MJPDAL.exe")
+                objRapi.GetDeviceFileAttributes("\Program Files\MJPDAL\MJPDAL.exe")
                 strExist = "EXIST"
             Catch ex As Exception
                 strExist = ex.Message
