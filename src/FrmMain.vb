@@ -290,9 +290,6 @@ Public Class FrmMain
 
         Catch ex As Exception
             Timer1.Enabled = False
-
-        Finally
-
         End Try
     End Sub
 
